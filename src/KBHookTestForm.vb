@@ -1,0 +1,605 @@
+Option Explicit On
+
+Partial Public Class KBHookTestForm
+    Inherits System.Windows.Forms.Form
+
+    Public layoutFlag As Integer
+    Public di_live As Boolean
+    Public previousChar As String
+    Public rflag As Integer
+    Public preBionjflag As Integer
+    Public curBionj As Integer
+    Public EN_DI As Boolean
+    Public ctrl_a As Boolean
+    Dim Y As Integer
+    Dim unblock As Boolean
+    Dim dv As DataView
+    Public pro As String
+    Public thr As String
+
+    Friend WithEvents btnClear As System.Windows.Forms.PictureBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+
+    ''' <summary>
+    ''' Handles every key press seen by the hook. layoutFlag 0, 1 and 2 each pick a layout, and any
+    ''' other value ignores all keys. Within a layout, the Alt+Shift toggle is checked first, so the
+    ''' key that completes the toggle is also handled below once EN_DI is True.
+    ''' </summary>
+    Private Sub m_Hook_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+        Dim t1 As String
+        Dim t2 As String
+        Dim t3 As String
+        Dim assam As Integer
+        Dim assam2 As Integer
+
+        If layoutFlag = 0 Then
+            ' Alt, Shift and Control are turned into "True"/"False" strings and converted back to
+            ' Boolean implicitly, which needs Option Strict to be off.
+            If e.Alt.ToString Then
+                If e.Shift.ToString Then
+
+                    ' The state flips on every KeyDown where both Alt and Shift are held. Turning
+                    ' off resets through Init, while turning on leaves state as it is.
+                    If EN_DI = False Then
+                        EN_DI = True
+                        btnClear.Image = My.Resources.ena
+                    ElseIf EN_DI = True Then
+                        EN_DI = False
+                        btnClear.Image = My.Resources.dis
+                        Init()
+                    End If
+                End If
+            End If
+
+            If EN_DI = True Then
+                If e.Control.ToString Then
+                    If e.KeyCode = Keys.A Then
+                        ' ctrl_a stays set until a Delete or Backspace is released in
+                        ' m_Hook_KeyUp, so a select-all followed by a delete resets the
+                        ' composition instead of trimming it.
+                        ctrl_a = True
+                    End If
+                End If
+                If e.Control.ToString Then
+                    If e.Alt.ToString Then
+                        If e.KeyCode = Keys.D4 Then
+                            ' Control is held here, so the unmodified-key branch below skips this
+                            ' key.
+                            SendKeys.Send("₹")
+                            Init()
+                        End If
+                    End If
+                End If
+
+                ' Space, Enter and Tab end a word and reset composition. e.Handled stays False, so
+                ' the key itself still reaches the application.
+                If e.KeyCode = Keys.Space Then
+                    Init()
+                End If
+
+                If e.KeyCode = Keys.Enter Then
+                    Init()
+                End If
+
+                If e.KeyCode = Keys.Tab Then
+                    Init()
+                End If
+
+                If e.KeyCode = Keys.Delete Then
+                    If ctrl_a = True Then
+                        Init()
+                        Exit Sub
+                    End If
+                End If
+
+                If e.KeyCode = Keys.Back Then
+                    ' While di_live is True, a Backspace is ignored here. The layout 1 cases raise
+                    ' it just before injecting their own {BS}, so that press is not taken as a
+                    ' user deletion.
+                    If di_live = False Then
+                        If ctrl_a = True Then
+                            Init()
+                            Exit Sub
+                        End If
+                        ' TextBox1 mirrors the Latin keys typed for the current word. Each
+                        ' Backspace drops one character, and an already empty buffer resets
+                        ' instead.
+                        If TextBox1.Text.Length > 0 Then
+                            TextBox1.Text = TextBox1.Text.Substring(0, TextBox1.Text.Length - 1)
+                        Else
+                            TextBox1.Text = ""
+                            Init()
+                        End If
+                        DENA("bksp")
+                    ElseIf di_live = True Then
+                    End If
+                End If
+
+                ' Only keys pressed without Control are converted. Ranges are exclusive: 65–90 is
+                ' A–Z, 186–222 the OEM punctuation keys and 48–57 the top-row digits.
+                If e.Control.ToString = False Then
+                    If e.KeyCode > 64 And e.KeyCode < 91 Then
+                        e.Handled = True
+                        t1 = Feed(e.KeyCode)
+                        ' These keys are already swallowed by e.Handled above, so they produce no
+                        ' output and are neither buffered nor passed to DENA.
+                        If t1 = "Y" Or t1.ToLower = "q" Or t1 = "J" Then
+                        Else
+                            TextBox1.Text += t1
+                            DENA(t1)
+                        End If
+                    ElseIf e.KeyCode > 185 And e.KeyCode < 223 Then
+                        t1 = Feed(e.KeyCode)
+                        ' Only these four punctuation results are swallowed and converted. All
+                        ' others reach the application unchanged after redo.
+                        If t1 = "." Or t1 = "~" Or t1 = "`" Or t1 = "<" Then
+                            TextBox1.Text += t1
+                            e.Handled = True
+                            DENA(t1)
+                        Else
+                            curBionj = 0
+                            TextBox1.Text += t1
+                            redo(t1)
+                        End If
+                    ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
+                        curBionj = 0
+                        t1 = Feed(e.KeyCode)
+                        TextBox1.Text += t1
+                        redo(t1)
+                        ' Any shifted digit not listed, such as "!" or "@", keeps e.Handled False
+                        ' and passes through as typed. SendKeys treats + ^ % ~ ( ) { } [ ] as
+                        ' control characters, so only the Assamese replacements are ever sent,
+                        ' never those keys themselves.
+                        Select Case t1
+                            Case "^"
+                                e.Handled = True
+                                SendKeys.Send("ঁ")
+                            Case "&"
+                                e.Handled = True
+                                SendKeys.Send("°")
+                            Case "*"
+                                e.Handled = True
+                                SendKeys.Send("৺")
+                            Case "0"
+                                e.Handled = True
+                                SendKeys.Send("০")
+                            Case "1"
+                                e.Handled = True
+                                SendKeys.Send("১")
+                            Case "2"
+                                e.Handled = True
+                                SendKeys.Send("২")
+                            Case "3"
+                                e.Handled = True
+                                SendKeys.Send("৩")
+                            Case "4"
+                                e.Handled = True
+                                SendKeys.Send("৪")
+                            Case "5"
+                                e.Handled = True
+                                SendKeys.Send("৫")
+                            Case "6"
+                                e.Handled = True
+                                SendKeys.Send("৬")
+                            Case "7"
+                                e.Handled = True
+                                SendKeys.Send("৭")
+                            Case "8"
+                                e.Handled = True
+                                SendKeys.Send("৮")
+                            Case "9"
+                                e.Handled = True
+                                SendKeys.Send("৯")
+                        End Select
+                    End If
+                End If
+            End If
+        ElseIf layoutFlag = 1 Then
+            If e.Alt.ToString Then
+                If e.Shift.ToString Then
+
+                    If EN_DI = False Then
+                        EN_DI = True
+                        btnClear.Image = My.Resources.ena
+                    ElseIf EN_DI = True Then
+                        EN_DI = False
+                        btnClear.Image = My.Resources.dis
+                        Init2()
+                    End If
+                End If
+            End If
+
+            If EN_DI = True Then
+                If e.Control.ToString Then
+                    If e.KeyCode = Keys.A Then
+                        ctrl_a = True
+                    End If
+                End If
+                If e.Control.ToString Then
+                    If e.Alt.ToString Then
+                        If e.KeyCode = Keys.D4 Then
+                            SendKeys.Send("₹")
+                        End If
+                    End If
+                End If
+
+                If e.KeyCode = Keys.Space Then
+                    Init2()
+                End If
+
+                If e.KeyCode = Keys.Enter Then
+                    Init2()
+                End If
+
+                If e.KeyCode = Keys.Tab Then
+                    Init2()
+                End If
+
+                If e.KeyCode = Keys.Delete Then
+                    If ctrl_a = True Then
+                        Init2()
+                        Exit Sub
+                    End If
+                End If
+
+                If e.KeyCode = Keys.Back Then
+                    If di_live = False Then
+                        If ctrl_a = True Then
+                            Init2()
+                            Exit Sub
+                        End If
+                        If TextBox1.Text.Length > 0 Then
+                            TextBox1.Text = TextBox1.Text.Substring(0, TextBox1.Text.Length - 1)
+                        Else
+                            TextBox1.Text = ""
+                            Init2()
+                        End If
+                        DENAINSC("bksp")
+                    ElseIf di_live = True Then
+                    End If
+                End If
+
+                If e.Control.ToString = False Then
+                    If e.KeyCode > 64 And e.KeyCode < 91 Then
+                        e.Handled = True
+                        t2 = Feed(e.KeyCode)
+                        ' In this layout these four letters are swallowed with no output.
+                        If t2 = "B" Or t2 = "N" Or t2 = "J" Or t2 = "Z" Then
+                        Else
+                            TextBox1.Text += t2
+                            DENAINSC(t2)
+                        End If
+                    ElseIf e.KeyCode > 185 And e.KeyCode < 223 Then
+                        t2 = Feed(e.KeyCode)
+                        TextBox1.Text += t2
+                        ' Keys not listed here pass through to the application unchanged. Each
+                        ' case that sends output first sets e.Handled so the original key is
+                        ' suppressed.
+                        Select Case t2
+                            Case "="
+                                e.Handled = True
+                                SendKeys.Send("ৃ")
+                            Case "+"
+                                e.Handled = True
+                                SendKeys.Send("ঋ")
+                            Case "_"
+                                e.Handled = True
+                                SendKeys.Send("ঃ")
+                            Case ">"
+                                e.Handled = True
+                                SendKeys.Send("।")
+                            Case "<"
+                                e.Handled = True
+                                SendKeys.Send("ষ")
+                            Case "`"
+                                e.Handled = True
+                                SendKeys.Send("॥")
+                            Case "|"
+                                e.Handled = True
+                                SendKeys.Send("°")
+                            Case "["
+                                e.Handled = True
+                                SendKeys.Send("ড")
+                                ' previousChar lets a following "]" turn the ড just sent into ড়
+                                ' (and "{" followed by "]" turn ঢ into ঢ়).
+                                previousChar = "["
+                            Case "]"
+                                e.Handled = True
+                                ' The previous letter is erased with an injected backspace and
+                                ' replaced by the combined form. Without a preceding "[" or "{",
+                                ' only the nukta sign is sent.
+                                If previousChar = "[" Then
+                                    di_live = True
+                                    SendKeys.Send("{BS}") 'to press backspace
+                                    SendKeys.Send("ড়")
+                                ElseIf previousChar = "{" Then
+                                    di_live = True
+                                    SendKeys.Send("{BS}") 'to press backspace
+                                    SendKeys.Send("ঢ়")
+                                Else
+                                    SendKeys.Send("়")
+                                End If
+                            Case "{"
+                                e.Handled = True
+                                SendKeys.Send("ঢ")
+                                previousChar = "{"
+                            Case "}"
+                                e.Handled = True
+                                SendKeys.Send("ঞ")
+                            Case "'"
+                                e.Handled = True
+                                SendKeys.Send("ট")
+                            Case """"
+                                e.Handled = True
+                                SendKeys.Send("ঠ")
+                            Case ";"
+                                e.Handled = True
+                                SendKeys.Send("চ")
+                            Case ":"
+                                e.Handled = True
+                                SendKeys.Send("ছ")
+                            Case "/"
+                                e.Handled = True
+                                SendKeys.Send("য়")
+                            Case "?"
+                                ' While unblock is True, a "?" is passed through rather than
+                                ' converted to য. "\" raises it around its own SendKeys of "?".
+                                If unblock Then
+                                    e.Handled = False
+                                Else
+                                    e.Handled = True
+                                    SendKeys.Send("য")
+                                End If
+                            Case "\"
+                                unblock = True
+                                e.Handled = True
+                                SendKeys.Send("?")
+                                ' This drops the "\" appended above, so the buffer does not hold
+                                ' it. Its length is at least one because t2 was just added.
+                                TextBox1.Text = TextBox1.Text.Substring(0, TextBox1.Text.Length - 1)
+                                unblock = False
+                        End Select
+                    ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
+                        t2 = Feed(e.KeyCode)
+                        TextBox1.Text += t2
+                        Select Case t2
+                            Case "#"
+                                e.Handled = True
+                                SendKeys.Send("্ৰ")
+                            Case "$"
+                                e.Handled = True
+                                SendKeys.Send("ৰ্")
+                            Case "%"
+                                e.Handled = True
+                                SendKeys.Send("জ্ঞ")
+                                previousChar = "%"
+                                ' These conjunct keys clear di_live, so the next user Backspace is
+                                ' handled normally again.
+                                di_live = False
+                            Case "^"
+                                e.Handled = True
+                                SendKeys.Send("ত্ৰ")
+                                previousChar = "^"
+                                di_live = False
+                            Case "&"
+                                e.Handled = True
+                                SendKeys.Send("ক্ষ")
+                                previousChar = "&"
+                                di_live = False
+                            Case "*"
+                                e.Handled = True
+                                SendKeys.Send("শ্ৰ")
+                                previousChar = "*"
+                                di_live = False
+                            Case "0"
+                                e.Handled = True
+                                SendKeys.Send("০")
+                            Case "1"
+                                e.Handled = True
+                                SendKeys.Send("১")
+                            Case "2"
+                                e.Handled = True
+                                SendKeys.Send("২")
+                            Case "3"
+                                e.Handled = True
+                                SendKeys.Send("৩")
+                            Case "4"
+                                e.Handled = True
+                                SendKeys.Send("৪")
+                            Case "5"
+                                e.Handled = True
+                                SendKeys.Send("৫")
+                            Case "6"
+                                e.Handled = True
+                                SendKeys.Send("৬")
+                            Case "7"
+                                e.Handled = True
+                                SendKeys.Send("৭")
+                            Case "8"
+                                e.Handled = True
+                                SendKeys.Send("৮")
+                            Case "9"
+                                e.Handled = True
+                                SendKeys.Send("৯")
+                        End Select
+                    End If
+                End If
+            End If
+        ElseIf layoutFlag = 2 Then
+            If e.Alt.ToString Then
+                If e.Shift.ToString Then
+
+                    If EN_DI = False Then
+                        EN_DI = True
+                        btnClear.Image = My.Resources.ena
+                    ElseIf EN_DI = True Then
+                        EN_DI = False
+                        btnClear.Image = My.Resources.dis
+                        Init2()
+                    End If
+                End If
+            End If
+
+            If EN_DI = True Then
+                If e.Control.ToString Then
+                    If e.KeyCode = Keys.A Then
+                        ctrl_a = True
+                    End If
+                End If
+                If e.Control.ToString Then
+                    If e.Alt.ToString Then
+                        If e.KeyCode = Keys.D4 Then
+                            SendKeys.Send("₹")
+                            Init2()
+                        End If
+                    End If
+                End If
+
+                If e.KeyCode = Keys.Space Then
+                    Init2()
+                End If
+
+                If e.KeyCode = Keys.Enter Then
+                    Init2()
+                End If
+
+                If e.KeyCode = Keys.Tab Then
+                    Init2()
+                End If
+
+                If e.KeyCode = Keys.Delete Then
+                    If ctrl_a = True Then
+                        Init2()
+                        Exit Sub
+                    End If
+                End If
+
+                If e.KeyCode = Keys.Back Then
+                    If di_live = False Then
+                        If ctrl_a = True Then
+                            Init2()
+                            Exit Sub
+                        End If
+                        If TextBox1.Text.Length > 0 Then
+                            TextBox1.Text = TextBox1.Text.Substring(0, TextBox1.Text.Length - 1)
+                        Else
+                            TextBox1.Text = ""
+                            Init2()
+                        End If
+                    ElseIf di_live = True Then
+                    End If
+                End If
+
+                If e.Control.ToString = False Then
+                    If e.KeyCode > 64 And e.KeyCode < 91 Then
+                        ' Every letter is swallowed here and handed to DENACUSTOM, including
+                        ' letters whose table entry is unchanged.
+                        e.Handled = True
+                        t3 = Feed(e.KeyCode)
+                        TextBox1.Text += t3
+                        DENACUSTOM(t3)
+                    ElseIf e.KeyCode > 185 And e.KeyCode < 223 Then
+                        t3 = Feed(e.KeyCode)
+                        TextBox1.Text += t3
+                        ' dv.Find returns -1 when no row matches. Every character Feed can return
+                        ' for these keys must therefore have a row in dv.
+                        assam = dv.Find(t3)
+                        ' A row whose Roman_char equals its Assamese_char means "leave as typed",
+                        ' so the original key goes through. Any other row is swallowed and
+                        ' converted.
+                        If dv(assam)("Roman_char").ToString = dv(assam)("Assamese_char").ToString Then
+                            e.Handled = False
+                        ElseIf dv(assam)("Roman_char").ToString <> dv(assam)("Assamese_char").ToString Then
+                            e.Handled = True
+                            DENACUSTOM(t3)
+                        End If
+                    ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
+                        t3 = Feed(e.KeyCode)
+                        TextBox1.Text += t3
+                        assam2 = dv.Find(t3)
+                        If dv(assam2)("Roman_char").ToString = dv(assam2)("Assamese_char").ToString Then
+                            e.Handled = False
+                        ElseIf dv(assam2)("Roman_char").ToString <> dv(assam2)("Assamese_char").ToString Then
+                            e.Handled = True
+                            DENACUSTOM(t3)
+                        End If
+                    End If
+                End If
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Runs on key release. Clearing ctrl_a and re-sending characters here happens after the
+    ''' Backspace from KeyDown has already reached the application, because e.Handled is never set
+    ''' for Back.
+    ''' </summary>
+    Private Sub m_Hook_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+        If EN_DI = True Then
+            If e.KeyCode = Keys.Delete Then
+                If ctrl_a = True Then
+                    ctrl_a = False
+                End If
+            End If
+
+            If e.KeyCode = Keys.Back Then
+                If di_live = False Then
+                    If ctrl_a = True Then
+                        ctrl_a = False
+                    End If
+                    ' After a user backspace, the matching character is sent again based on the
+                    ' last typed sequences in thr and pro. Example: thr "rri" with rflag 1 sends
+                    ' "্ৰৰ", and with rflag 0 sends "ৰৰ".
+                    If thr = "rri" Then
+                        If rflag = 1 Then
+                            SendKeys.Send("্ৰৰ")
+                        ElseIf rflag = 0 Then
+                            SendKeys.Send("ৰৰ")
+                        End If
+                    End If
+                    ' preBionjflag 1 sends the dependent vowel sign and 0 sends the independent
+                    ' vowel letter.
+                    If pro = "oi" Or pro = "ou" Then
+                        If preBionjflag = 1 Then
+                            SendKeys.Send("ো")
+                        ElseIf preBionjflag = 0 Then
+                            SendKeys.Send("ও")
+                        End If
+                    End If
+                    If pro = "uu" Then
+                        If preBionjflag = 1 Then
+                            SendKeys.Send("ু")
+                        ElseIf preBionjflag = 0 Then
+                            SendKeys.Send("উ")
+                        End If
+                    End If
+                    ' "ee" is skipped when the three-letter sequence is "eee".
+                    If pro = "ee" And thr <> "eee" Then
+                        If preBionjflag = 1 Then
+                            SendKeys.Send("ে")
+                        ElseIf preBionjflag = 0 Then
+                            SendKeys.Send("এ")
+                        End If
+                    End If
+                    ' With preBionjflag 1, "aa" sends nothing.
+                    If pro = "aa" Then
+                        If preBionjflag = 1 Then
+                        ElseIf preBionjflag = 0 Then
+                            SendKeys.Send("অ")
+                        End If
+                    End If
+                    If pro = "ii" Then
+                        If preBionjflag = 1 Then
+                            SendKeys.Send("ি")
+                        ElseIf preBionjflag = 0 Then
+                            SendKeys.Send("ই")
+                        End If
+                    End If
+                ElseIf di_live = True Then
+                End If
+            End If
+        End If
+    End Sub
+
+
+End Class
