@@ -31,7 +31,7 @@ Partial Public Class KBHookTestForm
 
     Private xmlFile As XmlReader
 
-    Private ds As DataSet
+    Private ds As New DataSet
 
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
@@ -308,7 +308,7 @@ Partial Public Class KBHookTestForm
         previousChar = ""
     End Sub
 
-    Private Sub KBHookTestForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub KBHookTestForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Corners are arcs inside 20×20 squares, giving a 10 px radius. The region is built from
         ' the size at load time and is not rebuilt here if the form is resized.
         Dim path As System.Drawing.Drawing2D.GraphicsPath = New System.Drawing.Drawing2D.GraphicsPath()
@@ -347,10 +347,10 @@ Partial Public Class KBHookTestForm
 
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
     End Sub
 
-    Private Sub Panel1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Panel1_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseDown
         ' Stores the cursor offset from the form's top-left corner. For example, with the form at
         ' (100,100) and a click at (130,110), the offset is (30,10). Dragging to (200,300) then
         ' moves the form to (170,290).
@@ -358,7 +358,7 @@ Partial Public Class KBHookTestForm
         Y = Control.MousePosition.Y - Me.Location.Y
     End Sub
 
-    Private Sub Panel1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub Panel1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             NewPoint = Control.MousePosition
             NewPoint.X -= X
@@ -367,12 +367,12 @@ Partial Public Class KBHookTestForm
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Me.Close()
         End
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         If ComboBox1.SelectedIndex = 0 Then
             layoutFlag = 0
             Init()
@@ -396,40 +396,40 @@ Partial Public Class KBHookTestForm
         End If
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Opens the menu just below the button.
         ContextMenuStrip1.Show(Button2, 0, Button2.Height)
     End Sub
 
-    Private Sub ManualToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ManualToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManualToolStripMenuItem.Click
         Help.ShowHelp(Me, "Help.chm", HelpNavigator.AssociateIndex)
     End Sub
 
-    Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
 
     End Sub
 
-    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         AboutBox1.Show()
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
-    Private Sub Button3_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button3_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.MouseHover
         ToolTip1.SetToolTip(Button3, "Minimize")
     End Sub
 
-    Private Sub ToolTip1_Popup(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PopupEventArgs)
+    Private Sub ToolTip1_Popup(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PopupEventArgs) Handles ToolTip1.Popup
 
     End Sub
 
-    Private Sub Button1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.MouseHover
         ToolTip1.SetToolTip(Button1, "Close")
     End Sub
 
-    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         ' layoutFlag 3 has no layout form to show here.
         If layoutFlag = 0 Then
             phnLayoutForm.Show()
@@ -440,28 +440,28 @@ Partial Public Class KBHookTestForm
         End If
     End Sub
 
-    Private Sub PictureBox1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseHover
         PictureBox1.Image = My.Resources.Keyboard2
         ToolTip1.SetToolTip(PictureBox1, "Show active keyboard layout")
     End Sub
 
-    Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
 
     End Sub
 
-    Private Sub PictureBox2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBox2_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseDown
         X = Control.MousePosition.X - Me.Location.X
         Y = Control.MousePosition.Y - Me.Location.Y
     End Sub
 
-    Private Sub PictureBox2_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox2_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox2.MouseHover
 
         PictureBox2.Cursor = Cursors.SizeAll
         ToolTip1.SetToolTip(PictureBox2, "Drag here to move the panel")
 
     End Sub
 
-    Private Sub PictureBox2_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub PictureBox2_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox2.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             NewPoint = Control.MousePosition
             NewPoint.X -= X
@@ -474,7 +474,7 @@ Partial Public Class KBHookTestForm
     ''' EN_DI is the state this button toggles. Only switching off clears the history, so switching
     ''' on keeps whatever was left from before.
     ''' </summary>
-    Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClear.Click
         If EN_DI = False Then
             EN_DI = True
             btnClear.Image = My.Resources.ena
@@ -486,15 +486,15 @@ Partial Public Class KBHookTestForm
         End If
     End Sub
 
-    Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel1.Paint
 
     End Sub
 
-    Private Sub btnClear_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnClear_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClear.MouseHover
         ToolTip1.SetToolTip(btnClear, "Click here to enable/disable Assamese typing")
     End Sub
 
-    Private Sub PictureBox1_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PictureBox1_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.MouseLeave
         PictureBox1.Image = My.Resources.Keyboard
     End Sub
 End Class

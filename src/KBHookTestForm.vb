@@ -19,13 +19,14 @@ Partial Public Class KBHookTestForm
 
     Friend WithEvents btnClear As System.Windows.Forms.PictureBox
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Private WithEvents m_Hook As New KeyboardHook
 
     ''' <summary>
     ''' Handles every key press seen by the hook. layoutFlag 0, 1 and 2 each pick a layout, and any
     ''' other value ignores all keys. Within a layout, the Alt+Shift toggle is checked first, so the
     ''' key that completes the toggle is also handled below once EN_DI is True.
     ''' </summary>
-    Private Sub m_Hook_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub m_Hook_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles m_Hook.KeyDown
         Dim t1 As String
         Dim t2 As String
         Dim t3 As String
@@ -534,7 +535,7 @@ Partial Public Class KBHookTestForm
     ''' Backspace from KeyDown has already reached the application, because e.Handled is never set
     ''' for Back.
     ''' </summary>
-    Private Sub m_Hook_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub m_Hook_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles m_Hook.KeyUp
         If EN_DI = True Then
             If e.KeyCode = Keys.Delete Then
                 If ctrl_a = True Then
@@ -601,5 +602,31 @@ Partial Public Class KBHookTestForm
         End If
     End Sub
 
-
+    ''' <summary>
+    ''' Returns the character that the key types on a US keyboard, with Shift and Caps Lock applied:
+    ''' a letter, a top-row digit or its shifted sign, or an OEM punctuation key (186-192, 219-222).
+    ''' Any other key gives "".
+    ''' </summary>
+    Public Function Feed(ByVal keyCode As Integer) As String
+        Dim shift As Boolean = KeyboardHook.GetAsyncKeyState(Keys.ShiftKey) < 0
+        Dim index As Integer
+        If keyCode > 64 And keyCode < 91 Then
+            If shift Xor (KeyboardHook.GetKeyState(Keys.CapsLock) And 1) = 1 Then
+                Return ChrW(keyCode)
+            End If
+            Return ChrW(keyCode + 32)
+        ElseIf keyCode > 47 And keyCode < 58 Then
+            index = keyCode - 48
+        ElseIf keyCode > 185 And keyCode < 193 Then
+            index = keyCode - 176
+        ElseIf keyCode > 218 And keyCode < 223 Then
+            index = keyCode - 202
+        Else
+            Return ""
+        End If
+        If shift Then
+            Return ")!@#$%^&*(:+<_>?~{|}""".Substring(index, 1)
+        End If
+        Return "0123456789;=,-./`[\]'".Substring(index, 1)
+    End Function
 End Class

@@ -1,0 +1,128 @@
+''' <summary>Keys pressed through user32's keybd_event, as Windows hands them to the hook.</summary>
+Public Class TypingTests
+    Private Shared Function Typed() As String
+        Return OnUi(Function() Form().TextBox1.Text)
+    End Function
+
+    <Fact>
+    Public Sub PhoneticTwoKeyLetterAndBackspace()
+        TypingOn(0)
+        Dim f = Form()
+        Press(Keys.K, Keys.H)
+        Assert.Equal("kh", Typed())
+        Assert.Equal("k", f.preCha)
+        Assert.Equal("h", f.previousChar)
+        ' Backspace undoes the h and replays the k, so the word is k again.
+        Press(Keys.Back)
+        Assert.Equal("k", Typed())
+        Assert.Equal("k", f.previousChar)
+        Assert.Equal("", f.preCha)
+        Assert.False(f.di_live)
+    End Sub
+
+    <Fact>
+    Public Sub PhoneticRaPhalaThenVowel()
+        TypingOn(0)
+        Dim f = Form()
+        Press(Keys.K, Keys.R, Keys.I)
+        Assert.Equal("kri", Typed())
+        Assert.Equal(1, f.r_kar)
+        Assert.Equal("kr", f.pro)
+        Assert.Equal(0, f.curBionj)
+        ' A consonant other than r clears r_kar.
+        Press(Keys.T)
+        Assert.Equal(0, f.r_kar)
+        Assert.Equal(1, f.curBionj)
+    End Sub
+
+    <Fact>
+    Public Sub PhoneticDigitsPunctuationAndWordEnds()
+        TypingOn(0)
+        Dim f = Form()
+        Press(Keys.K, Keys.D1)
+        Assert.Equal("k1", Typed())
+        Assert.Equal("1", f.previousChar)
+        Assert.Equal(0, f.curBionj)
+        Chord(Keys.OemSemicolon, Keys.ShiftKey)
+        Assert.Equal("k1:", Typed())
+        Chord(Keys.D5, Keys.ShiftKey)
+        Assert.Equal("k1:%", Typed())
+        Press(Keys.Space)
+        Assert.Equal("", Typed())
+        Assert.Equal("", f.previousChar)
+        ' Ctrl+Alt+4 sends the rupee sign and ends the word.
+        Press(Keys.K)
+        Chord(Keys.D4, Keys.ControlKey, Keys.Menu)
+        Assert.Equal("", Typed())
+        Assert.True(f.EN_DI)
+    End Sub
+
+    <Fact>
+    Public Sub PhoneticSwallowedKeysAndBackspaceOnAnEmptyWord()
+        TypingOn(0)
+        Dim f = Form()
+        Press(Keys.Q)
+        Chord(Keys.Y, Keys.ShiftKey)
+        Chord(Keys.J, Keys.ShiftKey)
+        Assert.Equal("", Typed())
+        Press(Keys.Back)
+        Assert.Equal("", Typed())
+        Assert.Equal("", f.previousChar)
+        ' Ctrl+A, then Backspace, resets the word instead of trimming it.
+        Press(Keys.K, Keys.A)
+        Chord(Keys.A, Keys.ControlKey)
+        Assert.True(f.ctrl_a)
+        Press(Keys.Back)
+        Assert.Equal("", Typed())
+        Assert.False(f.ctrl_a)
+    End Sub
+
+    <Fact>
+    Public Sub CapsLockAndShiftPickTheLetterCase()
+        TypingOn(0)
+        Press(Keys.Capital, Keys.K)
+        Chord(Keys.K, Keys.ShiftKey)
+        Press(Keys.Capital, Keys.K)
+        Assert.Equal("Kkk", Typed())
+    End Sub
+
+    <Fact>
+    Public Sub InscriptKeys()
+        TypingOn(1)
+        Dim f = Form()
+        Press(Keys.D)
+        Assert.Equal("d", f.previousChar)
+        Press(Keys.D)
+        Assert.Equal("dd", Typed())
+        Assert.Equal("", f.previousChar)
+        ' [ sets previousChar so that ] can make the nukta letter; \ types ? and leaves the buffer.
+        Press(Keys.OemOpenBrackets)
+        Assert.Equal("[", f.previousChar)
+        Press(Keys.OemCloseBrackets, Keys.OemPipe)
+        Assert.Equal("dd[]", Typed())
+        Chord(Keys.D3, Keys.ShiftKey)
+        Chord(Keys.B, Keys.ShiftKey)
+        Assert.Equal("dd[]#", Typed())
+        Chord(Keys.D5, Keys.ShiftKey)
+        Assert.Equal("%", f.previousChar)
+        Press(Keys.Space)
+        Assert.Equal("", Typed())
+        Assert.Equal(1, f.layoutFlag)
+    End Sub
+
+    <Fact>
+    Public Sub CustomLayoutTakesEveryKeyThroughTheTable()
+        TypingOn(2)
+        Dim all As New List(Of Keys)
+        For k = 65 To 90 : all.Add(k) : Next
+        For k = 48 To 57 : all.Add(k) : Next
+        For k = 186 To 192 : all.Add(k) : Next
+        For k = 219 To 222 : all.Add(k) : Next
+        For Each k In all
+            Press(k)
+            Chord(k, Keys.ShiftKey)
+        Next
+        Assert.Equal("aAbBcCdDeEfFgGhHiIjJkKlLmMnNoOpPqQrRsStTuUvVwWxXyYzZ0)1!2@3#4$5%6^7&8*9(;:=+,<-_.>/?`~[{\|]}'""", Typed())
+        Assert.Equal(2, Form().layoutFlag)
+    End Sub
+End Class
