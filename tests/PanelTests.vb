@@ -12,6 +12,28 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub ChoosingALayoutSetsLayoutFlagAndResetsTheWord()
+        Dim f = Form()
+        OnUi(Sub()
+                 f.ComboBox1.SelectedIndex = 0
+                 For Each choice In New Integer() {1, 2, 0, 3}
+                     f.EN_DI = True
+                     f.TextBox1.Text = "kr"
+                     f.previousChar = "r"
+                     f.r_kar = 1
+                     f.ComboBox1.SelectedIndex = choice
+                     Assert.Equal(choice, f.layoutFlag)
+                     Assert.Equal("", f.TextBox1.Text)
+                     Assert.Equal("", f.previousChar)
+                     ' Inscript and Custom keep the Phonetic history (Init2); Phonetic and Mouse Click clear it.
+                     Assert.Equal(If(choice = 1 Or choice = 2, 1, 0), f.r_kar)
+                     Assert.Equal(choice <> 3, f.EN_DI)
+                 Next
+                 Application.OpenForms.OfType(Of Rodali.mouseLayoutForm)().Single().Close()
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub BtnClearSwitchesTypingOnAndOffAgainWithTheStateReset()
         TypingOn(0)
         Dim f = Form()
