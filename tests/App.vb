@@ -37,12 +37,9 @@ Module App
 
     ''' <summary>Presses and releases each key in turn, as the keyboard hands keys to the hook.</summary>
     Public Sub Press(ByVal ParamArray keys() As Keys)
-        OnUi(Sub()
-                 For Each k As Keys In keys
-                     keybd_event(k, 0, 0, IntPtr.Zero)
-                     keybd_event(k, 0, 2, IntPtr.Zero)
-                 Next
-             End Sub)
+        For Each k As Keys In keys
+            Chord(k)
+        Next
     End Sub
 
     ''' <summary>Presses key while the modifiers are held.</summary>
