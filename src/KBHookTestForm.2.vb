@@ -699,7 +699,7 @@ Partial Public Class KBHookTestForm
                         di_live = True
                         SendKeys.Send("{BS}")
                         SendKeys.Send("{BS}")
-                        SendKeys.Send("ড্ৰ")
+                        SendKeys.Send("ঢ্ৰ")
                     ElseIf preCha = "t" Then
                         r_kar = 1
                         di_live = True

@@ -68,8 +68,9 @@ Partial Public Class KBHookTestForm
                 di_live = True
                 SendKeys.Send("{BS}")
                 SendKeys.Send("{BS}")
-                previousChar = ""
             End If
+            ' A Backspace also ends a pending "d", "[" or "{".
+            previousChar = ""
         Else
             ' Any other key breaks a pending "d" pair, so "d", "k", "d" gives two plain hasantas.
             previousChar = ""
@@ -338,8 +339,11 @@ Partial Public Class KBHookTestForm
         ' A relative path, resolved against the current working directory. ds.Tables(0) below
         ' requires the file to yield at least one table.
         xmlFile = XmlReader.Create("custom.kblt", New XmlReaderSettings())
-        ds.ReadXml(xmlFile)
-        xmlFile.Close()
+        Try
+            ds.ReadXml(xmlFile)
+        Finally
+            xmlFile.Close()
+        End Try
         ' Set so that lookups tell "a" from "A".
         ds.CaseSensitive = True
         dv = New DataView(ds.Tables(0))

@@ -273,6 +273,9 @@ Partial Public Class KBHookTestForm
                     ElseIf e.KeyCode > 185 And e.KeyCode < 223 Then
                         t2 = Feed(e.KeyCode)
                         TextBox1.Text += t2
+                        ' Any key but "]" ends a pending "d", "[" or "{", as a letter does in
+                        ' DENAINSC.
+                        If t2 <> "]" Then previousChar = ""
                         ' Keys not listed here pass through to the application unchanged. Each
                         ' case that sends output first sets e.Handled so the original key is
                         ' suppressed.
@@ -313,13 +316,16 @@ Partial Public Class KBHookTestForm
                                     di_live = True
                                     SendKeys.Send("{BS}") 'to press backspace
                                     SendKeys.Send("ড়")
+                                    di_live = False
                                 ElseIf previousChar = "{" Then
                                     di_live = True
                                     SendKeys.Send("{BS}") 'to press backspace
                                     SendKeys.Send("ঢ়")
+                                    di_live = False
                                 Else
                                     SendKeys.Send("়")
                                 End If
+                                previousChar = ""
                             Case "{"
                                 e.Handled = True
                                 SendKeys.Send("ঢ")
@@ -344,9 +350,12 @@ Partial Public Class KBHookTestForm
                                 SendKeys.Send("য়")
                             Case "?"
                                 ' While unblock is True, a "?" is passed through rather than
-                                ' converted to য. "\" raises it around its own SendKeys of "?".
+                                ' converted to য. "\" raises it before its own SendKeys of "?",
+                                ' and that "?", which reaches the hook after "\" is handled,
+                                ' lowers it.
                                 If unblock Then
                                     e.Handled = False
+                                    unblock = False
                                 Else
                                     e.Handled = True
                                     SendKeys.Send("য")
@@ -358,11 +367,13 @@ Partial Public Class KBHookTestForm
                                 ' This drops the "\" appended above, so the buffer does not hold
                                 ' it. Its length is at least one because t2 was just added.
                                 TextBox1.Text = TextBox1.Text.Substring(0, TextBox1.Text.Length - 1)
-                                unblock = False
                         End Select
                     ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
                         t2 = Feed(e.KeyCode)
                         TextBox1.Text += t2
+                        ' A digit key ends a pending "d", "[" or "{" too; the conjunct keys below
+                        ' set their own.
+                        previousChar = ""
                         Select Case t2
                             Case "#"
                                 e.Handled = True

@@ -276,7 +276,7 @@ Public Class mouseLayoutForm
         KeyboardButton(38, 33, 350, 535, My.Resources.Spa, JRowEight(1)) 'spa
         KeyboardButton(38, 33, 350, 575, My.Resources.Spha, JRowEight(2)) 'spha
         KeyboardButton(38, 33, 350, 615, My.Resources.Sma, JRowEight(3)) 'sma
-        KeyboardButton(38, 33, 350, 655, My.Resources.Ska, JRowEight(4)) 'ska
+        KeyboardButton(38, 33, 350, 655, My.Resources.d_ska, JRowEight(4)) 'ska
         KeyboardButton(38, 33, 350, 695, My.Resources.d_sta, JRowEight(5)) 'sta
 
         ' Bottom keys sit edge to edge. Tab 15+60=75 is where Space starts, 75+190=265 is where

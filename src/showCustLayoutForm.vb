@@ -8,8 +8,11 @@ Public Class showCustLayoutForm
     Private Sub showCustLayoutForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ds As New DataSet
         Dim xmlFile As XmlReader = XmlReader.Create("custom.kblt", New XmlReaderSettings())
-        ds.ReadXml(xmlFile)
-        xmlFile.Close()
+        Try
+            ds.ReadXml(xmlFile)
+        Finally
+            xmlFile.Close()
+        End Try
         DataGridView1.DataSource = ds.Tables(0)
     End Sub
 End Class

@@ -42,19 +42,21 @@ Module App
         Next
     End Sub
 
-    ''' <summary>Presses key while the modifiers are held.</summary>
-    Public Sub Chord(ByVal key As Keys, ByVal ParamArray modifiers() As Keys)
-        OnUi(Sub()
-                 For Each m As Keys In modifiers
-                     keybd_event(m, 0, 0, IntPtr.Zero)
-                 Next
-                 keybd_event(key, 0, 0, IntPtr.Zero)
-                 keybd_event(key, 0, 2, IntPtr.Zero)
-                 For Each m As Keys In modifiers
-                     keybd_event(m, 0, 2, IntPtr.Zero)
-                 Next
-             End Sub)
-    End Sub
+    ''' <summary>Presses key while the modifiers are held, and tells whether the hook let it through to the window.</summary>
+    Public Function Chord(ByVal key As Keys, ByVal ParamArray modifiers() As Keys) As Boolean
+        Return OnUi(Function()
+                        For Each m As Keys In modifiers
+                            keybd_event(m, 0, 0, IntPtr.Zero)
+                        Next
+                        keybd_event(key, 0, 0, IntPtr.Zero)
+                        Dim passed = Rodali.KeyboardHook.GetAsyncKeyState(key) < 0
+                        keybd_event(key, 0, 2, IntPtr.Zero)
+                        For Each m As Keys In modifiers
+                            keybd_event(m, 0, 2, IntPtr.Zero)
+                        Next
+                        Return passed
+                    End Function)
+    End Function
 
     ''' <summary>Raises a control's event through its protected On... method, as a click or a mouse move does.</summary>
     Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)

@@ -95,14 +95,28 @@ Public Class TypingTests
         Press(Keys.D)
         Assert.Equal("dd", Typed())
         Assert.Equal("", f.previousChar)
-        ' [ sets previousChar so that ] can make the nukta letter; \ types ? and leaves the buffer.
+        ' [ sets previousChar so that ] can make the nukta letter; ] ends the pair, and the next
+        ' Backspace is the user's and trims the word.
         Press(Keys.OemOpenBrackets)
         Assert.Equal("[", f.previousChar)
-        Press(Keys.OemCloseBrackets, Keys.OemPipe)
-        Assert.Equal("dd[]", Typed())
+        Press(Keys.OemCloseBrackets)
+        Assert.Equal("", f.previousChar)
+        Press(Keys.Back)
+        Assert.Equal("dd[", Typed())
+        Assert.False(f.di_live)
+        ' Any other key between [ and ], a Backspace too, ends the pair.
+        For Each other In New Keys() {Keys.OemSemicolon, Keys.D1, Keys.Back}
+            Press(Keys.OemOpenBrackets, other)
+            Assert.Equal("", f.previousChar)
+        Next
+        ' \ types ?, which comes back through the hook and goes through as it is; the user's own ? is য.
+        Press(Keys.Space, Keys.OemPipe)
+        Assert.Equal("", Typed())
+        Assert.True(Chord(Keys.OemQuestion, Keys.ShiftKey))
+        Assert.False(Chord(Keys.OemQuestion, Keys.ShiftKey))
         Chord(Keys.D3, Keys.ShiftKey)
         Chord(Keys.B, Keys.ShiftKey)
-        Assert.Equal("dd[]#", Typed())
+        Assert.Equal("??#", Typed())
         Chord(Keys.D5, Keys.ShiftKey)
         Assert.Equal("%", f.previousChar)
         Press(Keys.Space)
