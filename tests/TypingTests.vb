@@ -75,6 +75,7 @@ Public Class TypingTests
         Press(Keys.Back)
         Assert.Equal("", Typed())
         Assert.False(f.ctrl_a)
+        Assert.Equal("", f.thr)
     End Sub
 
     <Fact>
@@ -88,8 +89,13 @@ Public Class TypingTests
 
     <Fact>
     Public Sub InscriptKeys()
-        TypingOn(1)
+        TypingOn(0)
         Dim f = Form()
+        ' Choosing Inscript after a Phonetic word leaves no pair that m_Hook_KeyUp would answer
+        ' each Backspace with a vowel for.
+        Press(Keys.K, Keys.E, Keys.E, Keys.T)
+        OnUi(Sub() f.ComboBox1.SelectedIndex = 1)
+        Assert.Equal("", f.thr)
         Press(Keys.D)
         Assert.Equal("d", f.previousChar)
         Press(Keys.D)
