@@ -34,10 +34,8 @@ Partial Public Class KBHookTestForm
         Dim assam2 As Integer
 
         If layoutFlag = 0 Then
-            ' Alt, Shift and Control are turned into "True"/"False" strings and converted back to
-            ' Boolean implicitly, which needs Option Strict to be off.
-            If e.Alt.ToString Then
-                If e.Shift.ToString Then
+            If e.Alt Then
+                If e.Shift Then
 
                     ' The state flips on every KeyDown where both Alt and Shift are held. Turning
                     ' off resets through Init, while turning on leaves state as it is.
@@ -53,7 +51,7 @@ Partial Public Class KBHookTestForm
             End If
 
             If EN_DI = True Then
-                If e.Control.ToString Then
+                If e.Control Then
                     If e.KeyCode = Keys.A Then
                         ' ctrl_a stays set until a Delete or Backspace is released in
                         ' m_Hook_KeyUp, so a select-all followed by a delete resets the
@@ -61,8 +59,8 @@ Partial Public Class KBHookTestForm
                         ctrl_a = True
                     End If
                 End If
-                If e.Control.ToString Then
-                    If e.Alt.ToString Then
+                If e.Control Then
+                    If e.Alt Then
                         If e.KeyCode = Keys.D4 Then
                             ' Control is held here, so the unmodified-key branch below skips this
                             ' key.
@@ -118,7 +116,7 @@ Partial Public Class KBHookTestForm
 
                 ' Only keys pressed without Control are converted. Ranges are exclusive: 65–90 is
                 ' A–Z, 186–222 the OEM punctuation keys and 48–57 the top-row digits.
-                If e.Control.ToString = False Then
+                If e.Control = False Then
                     If e.KeyCode > 64 And e.KeyCode < 91 Then
                         e.Handled = True
                         t1 = Feed(e.KeyCode)
@@ -196,8 +194,8 @@ Partial Public Class KBHookTestForm
                 End If
             End If
         ElseIf layoutFlag = 1 Then
-            If e.Alt.ToString Then
-                If e.Shift.ToString Then
+            If e.Alt Then
+                If e.Shift Then
 
                     If EN_DI = False Then
                         EN_DI = True
@@ -211,13 +209,13 @@ Partial Public Class KBHookTestForm
             End If
 
             If EN_DI = True Then
-                If e.Control.ToString Then
+                If e.Control Then
                     If e.KeyCode = Keys.A Then
                         ctrl_a = True
                     End If
                 End If
-                If e.Control.ToString Then
-                    If e.Alt.ToString Then
+                If e.Control Then
+                    If e.Alt Then
                         If e.KeyCode = Keys.D4 Then
                             SendKeys.Send("₹")
                         End If
@@ -260,7 +258,7 @@ Partial Public Class KBHookTestForm
                     End If
                 End If
 
-                If e.Control.ToString = False Then
+                If e.Control = False Then
                     If e.KeyCode > 64 And e.KeyCode < 91 Then
                         e.Handled = True
                         t2 = Feed(e.KeyCode)
@@ -438,8 +436,8 @@ Partial Public Class KBHookTestForm
                 End If
             End If
         ElseIf layoutFlag = 2 Then
-            If e.Alt.ToString Then
-                If e.Shift.ToString Then
+            If e.Alt Then
+                If e.Shift Then
 
                     If EN_DI = False Then
                         EN_DI = True
@@ -453,13 +451,13 @@ Partial Public Class KBHookTestForm
             End If
 
             If EN_DI = True Then
-                If e.Control.ToString Then
+                If e.Control Then
                     If e.KeyCode = Keys.A Then
                         ctrl_a = True
                     End If
                 End If
-                If e.Control.ToString Then
-                    If e.Alt.ToString Then
+                If e.Control Then
+                    If e.Alt Then
                         If e.KeyCode = Keys.D4 Then
                             SendKeys.Send("₹")
                             Init2()
@@ -502,7 +500,7 @@ Partial Public Class KBHookTestForm
                     End If
                 End If
 
-                If e.Control.ToString = False Then
+                If e.Control = False Then
                     If e.KeyCode > 64 And e.KeyCode < 91 Then
                         ' Every letter is swallowed here and handed to DENACUSTOM, including
                         ' letters whose table entry is unchanged.
