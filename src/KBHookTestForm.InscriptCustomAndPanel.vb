@@ -14,7 +14,7 @@ Partial Public Class KBHookTestForm
 
     Public fi_precha, fo_precha As String
 
-    Public fi_rflag, fo_rflag, t_rflag, s_rflag, f_rfag As Integer
+    Public fi_rflag, fo_rflag, t_rflag, s_rflag, f_rflag As Integer
 
     Public f_precha, s_precha, t_precha As String
 
@@ -205,8 +205,8 @@ Partial Public Class KBHookTestForm
         curBionj = preBionj
         preBionj = preBionjflag
         preBionjflag = rflag
-        rflag = f_rfag
-        f_rfag = s_rflag
+        rflag = f_rflag
+        f_rflag = s_rflag
         s_rflag = t_rflag
         t_rflag = fo_rflag
         fo_rflag = fi_rflag
@@ -255,8 +255,8 @@ Partial Public Class KBHookTestForm
         fi_rflag = fo_rflag
         fo_rflag = t_rflag
         t_rflag = s_rflag
-        s_rflag = f_rfag
-        f_rfag = rflag
+        s_rflag = f_rflag
+        f_rflag = rflag
         rflag = preBionjflag
         preBionjflag = preBionj
         preBionj = curBionj
@@ -274,7 +274,7 @@ Partial Public Class KBHookTestForm
         curBionj = 0
         preBionjflag = 0
         rflag = 0
-        f_rfag = 0
+        f_rflag = 0
         s_rflag = 0
         t_rflag = 0
         fo_rflag = 0

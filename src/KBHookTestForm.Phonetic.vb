@@ -11,13 +11,13 @@ Partial Public Class KBHookTestForm
     ''' </summary>
     Public Sub DENA(ByVal key_Char As String)
 
-        Dim dik As Boolean
-        dik = key_Char.ToLower = "a" Or key_Char.ToLower = "e" Or key_Char.ToLower = "i" Or key_Char.ToLower = "o" Or key_Char.ToLower = "u"
+        Dim isVowel As Boolean
+        isVowel = key_Char.ToLower = "a" Or key_Char.ToLower = "e" Or key_Char.ToLower = "i" Or key_Char.ToLower = "o" Or key_Char.ToLower = "u"
 
 
         ' A vowel key, in either case, sets curBionj to 0. Every other key except "bksp" sets it
         ' to 1. The punctuation keys just below then override this value.
-        If dik = True Then
+        If isVowel = True Then
             curBionj = 0
         Else
             ' "bksp" leaves curBionj as it was, so the class of the previous key still governs the

@@ -27,11 +27,11 @@ Partial Public Class KBHookTestForm
     ''' key that completes the toggle is also handled below once EN_DI is True.
     ''' </summary>
     Private Sub m_Hook_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles m_Hook.KeyDown
-        Dim t1 As String
-        Dim t2 As String
-        Dim t3 As String
-        Dim assam As Integer
-        Dim assam2 As Integer
+        Dim phoneticChar As String
+        Dim inscriptChar As String
+        Dim customChar As String
+        Dim punctuationRow As Integer
+        Dim digitRow As Integer
 
         If layoutFlag = 0 Then
             If e.Alt Then
@@ -119,37 +119,37 @@ Partial Public Class KBHookTestForm
                 If e.Control = False Then
                     If e.KeyCode > 64 And e.KeyCode < 91 Then
                         e.Handled = True
-                        t1 = Feed(e.KeyCode)
+                        phoneticChar = Feed(e.KeyCode)
                         ' These keys are already swallowed by e.Handled above, so they produce no
                         ' output and are neither buffered nor passed to DENA.
-                        If t1 = "Y" Or t1.ToLower = "q" Or t1 = "J" Then
+                        If phoneticChar = "Y" Or phoneticChar.ToLower = "q" Or phoneticChar = "J" Then
                         Else
-                            TextBox1.Text += t1
-                            DENA(t1)
+                            TextBox1.Text += phoneticChar
+                            DENA(phoneticChar)
                         End If
                     ElseIf e.KeyCode > 185 And e.KeyCode < 223 Then
-                        t1 = Feed(e.KeyCode)
+                        phoneticChar = Feed(e.KeyCode)
                         ' Only these four punctuation results are swallowed and converted. All
                         ' others reach the application unchanged after redo.
-                        If t1 = "." Or t1 = "~" Or t1 = "`" Or t1 = "<" Then
-                            TextBox1.Text += t1
+                        If phoneticChar = "." Or phoneticChar = "~" Or phoneticChar = "`" Or phoneticChar = "<" Then
+                            TextBox1.Text += phoneticChar
                             e.Handled = True
-                            DENA(t1)
+                            DENA(phoneticChar)
                         Else
                             curBionj = 0
-                            TextBox1.Text += t1
-                            redo(t1)
+                            TextBox1.Text += phoneticChar
+                            redo(phoneticChar)
                         End If
                     ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
                         curBionj = 0
-                        t1 = Feed(e.KeyCode)
-                        TextBox1.Text += t1
-                        redo(t1)
+                        phoneticChar = Feed(e.KeyCode)
+                        TextBox1.Text += phoneticChar
+                        redo(phoneticChar)
                         ' Any shifted digit not listed, such as "!" or "@", keeps e.Handled False
                         ' and passes through as typed. SendKeys treats + ^ % ~ ( ) { } [ ] as
                         ' control characters, so only the Assamese replacements are ever sent,
                         ' never those keys themselves.
-                        Select Case t1
+                        Select Case phoneticChar
                             Case "^"
                                 e.Handled = True
                                 SendKeys.Send("ঁ")
@@ -261,23 +261,23 @@ Partial Public Class KBHookTestForm
                 If e.Control = False Then
                     If e.KeyCode > 64 And e.KeyCode < 91 Then
                         e.Handled = True
-                        t2 = Feed(e.KeyCode)
+                        inscriptChar = Feed(e.KeyCode)
                         ' In this layout these four letters are swallowed with no output.
-                        If t2 = "B" Or t2 = "N" Or t2 = "J" Or t2 = "Z" Then
+                        If inscriptChar = "B" Or inscriptChar = "N" Or inscriptChar = "J" Or inscriptChar = "Z" Then
                         Else
-                            TextBox1.Text += t2
-                            DENAINSC(t2)
+                            TextBox1.Text += inscriptChar
+                            DENAINSC(inscriptChar)
                         End If
                     ElseIf e.KeyCode > 185 And e.KeyCode < 223 Then
-                        t2 = Feed(e.KeyCode)
-                        TextBox1.Text += t2
+                        inscriptChar = Feed(e.KeyCode)
+                        TextBox1.Text += inscriptChar
                         ' Any key but "]" ends a pending "d", "[" or "{", as a letter does in
                         ' DENAINSC.
-                        If t2 <> "]" Then previousChar = ""
+                        If inscriptChar <> "]" Then previousChar = ""
                         ' Keys not listed here pass through to the application unchanged. Each
                         ' case that sends output first sets e.Handled so the original key is
                         ' suppressed.
-                        Select Case t2
+                        Select Case inscriptChar
                             Case "="
                                 e.Handled = True
                                 SendKeys.Send("ৃ")
@@ -362,17 +362,18 @@ Partial Public Class KBHookTestForm
                                 unblock = True
                                 e.Handled = True
                                 SendKeys.Send("?")
-                                ' This drops the "\" appended above, so the buffer does not hold
-                                ' it. Its length is at least one because t2 was just added.
+                                ' This drops the "\" appended above, so the buffer does not
+                                ' hold it. Its length is at least one because inscriptChar was
+                                ' just added.
                                 TextBox1.Text = TextBox1.Text.Substring(0, TextBox1.Text.Length - 1)
                         End Select
                     ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
-                        t2 = Feed(e.KeyCode)
-                        TextBox1.Text += t2
+                        inscriptChar = Feed(e.KeyCode)
+                        TextBox1.Text += inscriptChar
                         ' A digit key ends a pending "d", "[" or "{" too; the conjunct keys below
                         ' set their own.
                         previousChar = ""
-                        Select Case t2
+                        Select Case inscriptChar
                             Case "#"
                                 e.Handled = True
                                 SendKeys.Send("্ৰ")
@@ -505,33 +506,33 @@ Partial Public Class KBHookTestForm
                         ' Every letter is swallowed here and handed to DENACUSTOM, including
                         ' letters whose table entry is unchanged.
                         e.Handled = True
-                        t3 = Feed(e.KeyCode)
-                        TextBox1.Text += t3
-                        DENACUSTOM(t3)
+                        customChar = Feed(e.KeyCode)
+                        TextBox1.Text += customChar
+                        DENACUSTOM(customChar)
                     ElseIf e.KeyCode > 185 And e.KeyCode < 223 Then
-                        t3 = Feed(e.KeyCode)
-                        TextBox1.Text += t3
+                        customChar = Feed(e.KeyCode)
+                        TextBox1.Text += customChar
                         ' dv.Find returns -1 when no row matches. Every character Feed can return
                         ' for these keys must therefore have a row in dv.
-                        assam = dv.Find(t3)
+                        punctuationRow = dv.Find(customChar)
                         ' A row whose Roman_char equals its Assamese_char means "leave as typed",
                         ' so the original key goes through. Any other row is swallowed and
                         ' converted.
-                        If dv(assam)("Roman_char").ToString = dv(assam)("Assamese_char").ToString Then
+                        If dv(punctuationRow)("Roman_char").ToString = dv(punctuationRow)("Assamese_char").ToString Then
                             e.Handled = False
-                        ElseIf dv(assam)("Roman_char").ToString <> dv(assam)("Assamese_char").ToString Then
+                        ElseIf dv(punctuationRow)("Roman_char").ToString <> dv(punctuationRow)("Assamese_char").ToString Then
                             e.Handled = True
-                            DENACUSTOM(t3)
+                            DENACUSTOM(customChar)
                         End If
                     ElseIf e.KeyCode > 47 And e.KeyCode < 58 Then
-                        t3 = Feed(e.KeyCode)
-                        TextBox1.Text += t3
-                        assam2 = dv.Find(t3)
-                        If dv(assam2)("Roman_char").ToString = dv(assam2)("Assamese_char").ToString Then
+                        customChar = Feed(e.KeyCode)
+                        TextBox1.Text += customChar
+                        digitRow = dv.Find(customChar)
+                        If dv(digitRow)("Roman_char").ToString = dv(digitRow)("Assamese_char").ToString Then
                             e.Handled = False
-                        ElseIf dv(assam2)("Roman_char").ToString <> dv(assam2)("Assamese_char").ToString Then
+                        ElseIf dv(digitRow)("Roman_char").ToString <> dv(digitRow)("Assamese_char").ToString Then
                             e.Handled = True
-                            DENACUSTOM(t3)
+                            DENACUSTOM(customChar)
                         End If
                     End If
                 End If
