@@ -265,7 +265,8 @@ Partial Public Class KBHookTestForm
     End Sub
 
     ''' <summary>
-    ''' Full reset of both 12-slot histories, r_kar, and pro and thr, which m_Hook_KeyUp reads.
+    ''' Full reset of both 12-slot histories, r_kar, and lastTwoKeys and lastThreeKeys, which
+    ''' m_Hook_KeyUp reads.
     ''' </summary>
     Public Sub Init()
         TextBox1.Text = ""
@@ -288,8 +289,8 @@ Partial Public Class KBHookTestForm
         previousChar = ""
         preCha = ""
         maspreCha = ""
-        pro = ""
-        thr = ""
+        lastTwoKeys = ""
+        lastThreeKeys = ""
         f_precha = ""
         s_precha = ""
         t_precha = ""
@@ -303,14 +304,14 @@ Partial Public Class KBHookTestForm
     End Sub
 
     ''' <summary>
-    ''' Clears only the box, previousChar, and pro and thr (so that m_Hook_KeyUp re-sends no
-    ''' Phonetic vowel), and leaves the histories intact. Inscript and Custom use this.
+    ''' Clears only the box, previousChar, and lastTwoKeys and lastThreeKeys (so that m_Hook_KeyUp
+    ''' re-sends no Phonetic vowel), and leaves the histories intact. Inscript and Custom use this.
     ''' </summary>
     Public Sub Init2()
         TextBox1.Text = ""
         previousChar = ""
-        pro = ""
-        thr = ""
+        lastTwoKeys = ""
+        lastThreeKeys = ""
     End Sub
 
     Private Sub KBHookTestForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

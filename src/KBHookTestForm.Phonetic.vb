@@ -1989,19 +1989,19 @@ Partial Public Class KBHookTestForm
             End If
         End If
 
-        ' pro is preCha followed by previousChar, and thr puts maspreCha in front of pro. The
-        ' backspace rules below match against these strings.
-        pro = preCha + previousChar
-        thr = maspreCha + pro
+        ' lastTwoKeys is preCha followed by previousChar, and lastThreeKeys puts maspreCha in front
+        ' of lastTwoKeys. The backspace rules below match against these strings.
+        lastTwoKeys = preCha + previousChar
+        lastThreeKeys = maspreCha + lastTwoKeys
         ' The backspace branch. Each rule here may send extra {BS} or call Undo, and what runs
         ' depends on the last two or three keys.
         If key_Char = "bksp" Then
             ' These three-key sequences were built in two merging steps. Each one gets one {BS}
             ' here before the later steps run.
-            If thr = "shc" Or thr = "nGc" Or thr = "nGj" Or thr = "nGC" Or thr = "Ngk" Then
+            If lastThreeKeys = "shc" Or lastThreeKeys = "nGc" Or lastThreeKeys = "nGj" Or lastThreeKeys = "nGC" Or lastThreeKeys = "Ngk" Then
                 di_live = True
                 SendKeys.Send("{BS}")
-            ElseIf thr = "ngg" Or thr = "ngl" Or thr = "ngr" Or thr = "ngw" Or thr = "ngm" Or thr = "ngd" Or thr = "ngn" Or thr = "Ngl" Or thr = "Ngw" Or thr = "Ngd" Or thr = "Ngn" Or thr = "Ngr" Then
+            ElseIf lastThreeKeys = "ngg" Or lastThreeKeys = "ngl" Or lastThreeKeys = "ngr" Or lastThreeKeys = "ngw" Or lastThreeKeys = "ngm" Or lastThreeKeys = "ngd" Or lastThreeKeys = "ngn" Or lastThreeKeys = "Ngl" Or lastThreeKeys = "Ngw" Or lastThreeKeys = "Ngd" Or lastThreeKeys = "Ngn" Or lastThreeKeys = "Ngr" Then
                 Undo(key_Char)
                 Exit Sub
             End If
@@ -2021,7 +2021,7 @@ Partial Public Class KBHookTestForm
 
             ' For letters made from two keys, the last step is undone, the previous key is
             ' replayed through this method, and then one more character is removed.
-            If pro = "sh" Or pro = "t~" Or pro = "bh" Or pro = "dh" Or pro = "Ng" Or pro = "Rh" Or pro = "nG" Or pro = "kh" Or pro = "gh" Or pro = "ch" Or pro = "jh" Or pro = "Dh" Or pro = "ph" Or pro = "ng" Or pro = "th" Or pro = "Th" Then
+            If lastTwoKeys = "sh" Or lastTwoKeys = "t~" Or lastTwoKeys = "bh" Or lastTwoKeys = "dh" Or lastTwoKeys = "Ng" Or lastTwoKeys = "Rh" Or lastTwoKeys = "nG" Or lastTwoKeys = "kh" Or lastTwoKeys = "gh" Or lastTwoKeys = "ch" Or lastTwoKeys = "jh" Or lastTwoKeys = "Dh" Or lastTwoKeys = "ph" Or lastTwoKeys = "ng" Or lastTwoKeys = "th" Or lastTwoKeys = "Th" Then
                 Undo(key_Char)
                 ' This replays the previous key through the same method. Because the key is not
                 ' "bksp", that call ends in redo rather than Undo.
@@ -2038,7 +2038,7 @@ Partial Public Class KBHookTestForm
                 ' Exit For stops at the first match, so a pair listed twice still counts only
                 ' once.
                 For Each word In zukta_khar
-                    If pro = word Then
+                    If lastTwoKeys = word Then
                         di_live = True
                         SendKeys.Send("{BS}")
                         Exit For

@@ -14,8 +14,8 @@ Partial Public Class KBHookTestForm
     Dim Y As Integer
     Dim unblock As Boolean
     Dim dv As DataView
-    Public pro As String
-    Public thr As String
+    Public lastTwoKeys As String
+    Public lastThreeKeys As String
 
     Friend WithEvents btnClear As System.Windows.Forms.PictureBox
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
@@ -559,9 +559,9 @@ Partial Public Class KBHookTestForm
                         ctrl_a = False
                     End If
                     ' After a user backspace, the matching character is sent again based on the
-                    ' last typed sequences in thr and pro. Example: thr "rri" with rflag 1 sends
-                    ' "্ৰৰ", and with rflag 0 sends "ৰৰ".
-                    If thr = "rri" Then
+                    ' last typed sequences in lastThreeKeys and lastTwoKeys. Example: lastThreeKeys
+                    ' "rri" with rflag 1 sends "্ৰৰ", and with rflag 0 sends "ৰৰ".
+                    If lastThreeKeys = "rri" Then
                         If rflag = 1 Then
                             SendKeys.Send("্ৰৰ")
                         ElseIf rflag = 0 Then
@@ -570,14 +570,14 @@ Partial Public Class KBHookTestForm
                     End If
                     ' preBionjflag 1 sends the dependent vowel sign and 0 sends the independent
                     ' vowel letter.
-                    If pro = "oi" Or pro = "ou" Then
+                    If lastTwoKeys = "oi" Or lastTwoKeys = "ou" Then
                         If preBionjflag = 1 Then
                             SendKeys.Send("ো")
                         ElseIf preBionjflag = 0 Then
                             SendKeys.Send("ও")
                         End If
                     End If
-                    If pro = "uu" Then
+                    If lastTwoKeys = "uu" Then
                         If preBionjflag = 1 Then
                             SendKeys.Send("ু")
                         ElseIf preBionjflag = 0 Then
@@ -585,7 +585,7 @@ Partial Public Class KBHookTestForm
                         End If
                     End If
                     ' "ee" is skipped when the three-letter sequence is "eee".
-                    If pro = "ee" And thr <> "eee" Then
+                    If lastTwoKeys = "ee" And lastThreeKeys <> "eee" Then
                         If preBionjflag = 1 Then
                             SendKeys.Send("ে")
                         ElseIf preBionjflag = 0 Then
@@ -593,13 +593,13 @@ Partial Public Class KBHookTestForm
                         End If
                     End If
                     ' With preBionjflag 1, "aa" sends nothing.
-                    If pro = "aa" Then
+                    If lastTwoKeys = "aa" Then
                         If preBionjflag = 1 Then
                         ElseIf preBionjflag = 0 Then
                             SendKeys.Send("অ")
                         End If
                     End If
-                    If pro = "ii" Then
+                    If lastTwoKeys = "ii" Then
                         If preBionjflag = 1 Then
                             SendKeys.Send("ি")
                         ElseIf preBionjflag = 0 Then

@@ -27,7 +27,7 @@ Public Class TypingTests
         Press(Keys.K, Keys.R, Keys.I)
         Assert.Equal("kri", Typed())
         Assert.Equal(1, f.r_kar)
-        Assert.Equal("kr", f.pro)
+        Assert.Equal("kr", f.lastTwoKeys)
         Assert.Equal(0, f.curBionj)
         ' A consonant other than r clears r_kar.
         Press(Keys.T)
@@ -75,7 +75,7 @@ Public Class TypingTests
         Press(Keys.Back)
         Assert.Equal("", Typed())
         Assert.False(f.ctrl_a)
-        Assert.Equal("", f.thr)
+        Assert.Equal("", f.lastThreeKeys)
     End Sub
 
     <Fact>
@@ -95,7 +95,7 @@ Public Class TypingTests
         ' each Backspace with a vowel for.
         Press(Keys.K, Keys.E, Keys.E, Keys.T)
         OnUi(Sub() f.ComboBox1.SelectedIndex = 1)
-        Assert.Equal("", f.thr)
+        Assert.Equal("", f.lastThreeKeys)
         Press(Keys.D)
         Assert.Equal("d", f.previousChar)
         Press(Keys.D)
