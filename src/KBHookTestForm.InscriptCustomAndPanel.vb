@@ -405,7 +405,7 @@ Partial Public Class KBHookTestForm
         End If
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Opens the menu just below the button.
         ContextMenuStrip1.Show(Button2, 0, Button2.Height)
     End Sub
